@@ -56,7 +56,7 @@ Module Module3
         For Each strLine In My.Computer.FileSystem.GetFiles(MyFolder_Val)
             If Right(strLine, 4) = ".txt" Then
                 ' FolderName is ByRef, so each call rewrites MyFolder_Val with the folder part,
-                ' trailing backslash included. GetFiles has already been evaluated, so the loop is
+                ' trailing separator included. GetFiles has already been evaluated, so the loop is
                 ' unaffected.
                 Dim fname As String = Devide_FileName(strLine, MyFolder_Val)
                 If Left(fname, 2) = "Z-" Or Left(fname, 2) = "z-" Then
@@ -77,13 +77,13 @@ Module Module3
     Public Function Devide_FileName(ByVal FileName As String, ByRef FolderName As String) As String
         Dim i As Integer = 0
         Dim k As Integer
-        ' This finds the last backslash. For "C:\a\b.txt", k ends at 5, the folder is "C:\a\" and
-        ' the result is "b.txt". With no backslash k stays 0, the folder becomes "" and the whole
-        ' name is returned.
+        ' This finds the last directory separator ("\" on Windows, "/" elsewhere). For "C:\a\b.txt",
+        ' k ends at 5, the folder is "C:\a\" and the result is "b.txt". With no separator k stays 0,
+        ' the folder becomes "" and the whole name is returned.
         Do
             k = i
             i += 1
-            i = InStr(i, FileName, "\")
+            i = InStr(i, FileName, IO.Path.DirectorySeparatorChar)
             If i = 0 Then Exit Do
         Loop
         FolderName = Left(FileName, k)
@@ -101,7 +101,6 @@ Module Module3
     Public SaveCheck As Boolean = True
     Public Function SaveData() As Boolean
         Dim Ans As MsgBoxResult
-        Dim strFileName As String = ""
         ' The result is True only when the save dialog was opened. No closes Form1 and Cancel does
         ' nothing; both return False.
         SaveData = False
@@ -113,21 +112,6 @@ Module Module3
                 ' Show is modeless, so this returns before a name is chosen. This function writes
                 ' no file.
                 Dialog2.Show()
-                Dialog2.Left = DlogLeft
-                Dialog2.Top = DlogTop
-                Dim strlines As String = ""
-                Dialog2.ListBox1.Items.Clear()
-                Dialog2.Text = " [保存]　保存するファイル名を設定してください。"
-                For Each strlines In My.Computer.FileSystem.GetFiles(MyFolder_Val)
-                    If Right(strlines, 4) = ".txt" Then
-                        Dim fname As String = Devide_FileName(strlines, MyFolder_Val)
-                        strFileName &= ":" & fname
-                        If Left(fname, 2) = "Z-" Or Left(fname, 2) = "z-" Then
-                            Dialog2.ListBox1.Items.Add(fname)
-                        End If
-                    End If
-                Next
-                Dialog2.TextBox1.Text = ".txt"
                 SaveData = True
                 Exit Function
 
@@ -136,6 +120,33 @@ Module Module3
                 Form1.Close()
             End If
         End If
+    End Function
+
+    '************************************************************************************
+    '名称；SetSaveDialog
+    '機能；保存ダイアログを設定し、図形データを保存するフォルダーのファイル名を一覧にする
+    '** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** ** **
+    '引数；なし
+    '関数値；「:」で区切られたファイル名（SameNameIn に渡す形）
+    '************************************************************************************
+    Public Function SetSaveDialog() As String
+        Dim strFileName As String = ""
+        Dialog2.Left = DlogLeft
+        Dialog2.Top = DlogTop
+        Dim strlines As String = ""
+        Dialog2.ListBox1.Items.Clear()
+        Dialog2.Text = " [保存]　保存するファイル名を設定してください。"
+        For Each strlines In My.Computer.FileSystem.GetFiles(MyFolder_Val)
+            If Right(strlines, 4) = ".txt" Then
+                Dim fname As String = Devide_FileName(strlines, MyFolder_Val)
+                strFileName &= ":" & fname
+                If Left(fname, 2) = "Z-" Or Left(fname, 2) = "z-" Then
+                    Dialog2.ListBox1.Items.Add(fname)
+                End If
+            End If
+        Next
+        Dialog2.TextBox1.Text = ".txt"
+        SetSaveDialog = strFileName
     End Function
 
     '************************************************************************************
