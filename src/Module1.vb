@@ -526,7 +526,7 @@ Module Module1
         If Jj > Jj2 Then BuffPiki = Jj : Jj = Jj2 : Jj2 = BuffPiki
 
         If Ii <= Jj And Jj <= ii2 And ii2 <= Jj2 Then DomainTogo = "(" & Ii & "," & Jj2 & ")"
-        If Ii = Jj And Jj2 < ii2 Then DomainTogo = "(" & Ii & "," & ii2 & ")"
+        If Ii <= Jj And Jj2 < ii2 Then DomainTogo = "(" & Ii & "," & ii2 & ")"
 
         If Jj < Ii And Ii <= Jj2 And Jj2 <= ii2 Then DomainTogo = "(" & Jj & "," & ii2 & ")"
         If Jj < Ii And ii2 < Jj2 Then DomainTogo = "(" & Jj & "," & Jj2 & ")"
