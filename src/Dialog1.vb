@@ -6,6 +6,7 @@ Public Class Dialog1
     End Sub
 
     Private Sub Dialog1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' ウィンドウ マネージャーが前面にしない時も、ここで前面にして一覧を作らせる
         Me.Activate()
     End Sub
 
