@@ -67,6 +67,7 @@ Module Module1
         gr.DrawImage(Form2.PictureBox1.BackgroundImage, _
               New Rectangle(0, 0, 810, 610), _
              0, 0, 810, 610, GraphicsUnit.Pixel, bmpatr)
+        gr.Dispose()
     End Sub
     Public Sub DrawFigure(ByVal FigureData As String)
         Call DrawLines(FigureData)

@@ -87,10 +87,28 @@ Public Class ConsoleTests
         Return EraseSpace(FigureData)
     End Function
 
+    ' The colour of 座標平面's picture at pixel (x, y), read back from the screen.
+    Private Shared Function ScreenColour(x As Integer, y As Integer) As Integer
+        Using b As New Drawing.Bitmap(1, 1), g = Drawing.Graphics.FromImage(b)
+            g.CopyFromScreen(Global.PlaneFigure4.My.Forms.Form2.PictureBox1.PointToScreen(New Drawing.Point(x, y)), Drawing.Point.Empty, New Drawing.Size(1, 1))
+            Return b.GetPixel(0, 0).ToArgb()
+        End Using
+    End Function
+
     <Fact>
     Public Sub EraseLeavesTheRestOfTheSegment()
-        Assert.Equal("[Black](2,2)(4,4)", Erased("[Black](0,0)(4,4)", "0", "0", "2", "2"))
+        Dim f = ShowConsole(Erasing)
+        FigureData = "[Black](0,0)(4,4)"
+        Pump(Function() False, 1)       ' 座標平面 paints itself first, or its paint would wipe the drawing
+        DrawFigure(FigureData)
+        Type(f, "0", "0", "2", "2")
+        f.DrawButton.PerformClick()
+        Assert.Equal("[Black](2,2)(4,4)", EraseSpace(FigureData))
         Assert.True(OpenCheck)
+        Pump(Function() False, 1)
+        ' Plane points (1,1) and (3,3): the erased piece is white again, the rest is still drawn.
+        Assert.Equal(Drawing.Color.White.ToArgb(), ScreenColour(425, 286))
+        Assert.Equal(Drawing.Color.Black.ToArgb(), ScreenColour(465, 246))
     End Sub
 
     <Fact>

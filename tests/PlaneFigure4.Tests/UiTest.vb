@@ -44,9 +44,9 @@ Public MustInherit Class UiTest
         f.x1.Text = x1 : f.y1.Text = y1 : f.x2.Text = x2 : f.y2.Text = y2
     End Sub
 
-    ' Handles window events until done says so, for at most ten seconds.
-    Protected Shared Sub Pump(done As Func(Of Boolean))
-        Dim limit = Now.AddSeconds(10)
+    ' Handles window events until done says so, for at most the given seconds.
+    Protected Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Integer = 10)
+        Dim limit = Now.AddSeconds(seconds)
         Do Until done() OrElse Now > limit
             Application.DoEvents()
             Threading.Thread.Sleep(10)
