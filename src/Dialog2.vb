@@ -26,9 +26,13 @@ Public Class Dialog2
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-        EndCheck = False
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
+    End Sub
+
+    ' OK 以外で閉じたとき（キャンセル、閉じるボタン、Alt+F4）は 終了ボタンからの保存を取り消す
+    Private Sub Dialog2_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.DialogResult <> System.Windows.Forms.DialogResult.OK Then EndCheck = False
     End Sub
 
 End Class

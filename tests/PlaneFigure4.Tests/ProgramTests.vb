@@ -73,7 +73,7 @@ Public Class ProgramTests
         Assert.Equal(2, Said.Count)
     End Sub
 
-    ' 終了 with unsaved changes, Yes: the save closes 操作卓; Cancel in the save dialog keeps it open.
+    ' 終了 with unsaved changes, Yes: the save closes 操作卓; Cancel or the close box in the save dialog keeps it open.
     <Fact>
     Public Sub EndSavesThenCloses()
         FigureData = "[Red](0,0)(3,3)" : SaveCheck = False
@@ -85,6 +85,16 @@ Public Class ProgramTests
         d.Cancel_Button.PerformClick()
         Assert.False(EndCheck)
         Assert.True(f.Visible)
+        Answers.Enqueue(DialogResult.Yes)
+        f.ENDButton.PerformClick()
+        Global.PlaneFigure4.My.Forms.Dialog2.Close()
+        f.SaveButton.PerformClick()
+        d = Global.PlaneFigure4.My.Forms.Dialog2
+        d.TextBox1.Text = "Z-after.txt"
+        d.OK_Button.PerformClick()
+        Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "Z-after.txt")))
+        Assert.True(f.Visible)
+        SaveCheck = False
         Answers.Enqueue(DialogResult.Yes)
         f.ENDButton.PerformClick()
         d = Global.PlaneFigure4.My.Forms.Dialog2
