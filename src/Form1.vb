@@ -238,7 +238,7 @@ Public Class Form1
         HanteiData = "(" & CStr(ShisyaGonyu(x2)) & "," & CStr(ShisyaGonyu(y2)) & ")" & "(" & CStr(ShisyaGonyu(x1)) & "," & CStr(ShisyaGonyu(y1)) & ")"
 
         ' 比較対象がなければ、何もせず、終わる
-        If CutLine(SakujyoData) = CutLine(HanteiData) Then
+        If Not (CutLine(SakujyoData) Or CutLine(HanteiData)) Then
             MsgBox("線分 (" & x1 & "," & y1 & ") - (" & x2 & "," & y2 & ") はありません。")
             SenbunSakujyo = False
             Me.x1.Focus()          ' x1 にカーソル
@@ -521,6 +521,7 @@ Public Class Form1
 
         P.StartInfo.FileName = HelpHtmlFile
         P.Start()
+        P.Dispose()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As EventArgs)

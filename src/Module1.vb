@@ -135,6 +135,7 @@ Module Module1
             Case "brown" : TransColorIN = Color.Brown
             Case "purple" : TransColorIN = Color.Purple
             Case "orange" : TransColorIN = Color.Orange
+            Case "white" : TransColorIN = Color.White
             Case Else : TransColorIN = Color.Black
         End Select
 
@@ -171,11 +172,13 @@ Module Module1
         Dim Pn1 As Pen = New Pen(Iro, Thick)
 
         ' Drawing through CreateGraphics is not kept. A repaint of the picture box erases it.
-        Form2.PictureBox1.CreateGraphics().DrawLine(Pn1, _
+        Dim gr As Graphics = Form2.PictureBox1.CreateGraphics()
+        gr.DrawLine(Pn1, _
                                         CSng(XLeave + 20 * x1), _
                                         YLeave - 20 * CSng(y1), _
                                         XLeave + 20 * CSng(x2), _
                                         YLeave - 20 * CSng(y2))
+        gr.Dispose() : Pn1.Dispose()
 
     End Sub
 
@@ -185,7 +188,9 @@ Module Module1
         Dim drawBrush As New System.Drawing.SolidBrush(System.Drawing.Color.DimGray)
         ' yy is the horizontal pixel and xx the vertical one of the text's top-left corner.
         Dim drawPoint As New System.Drawing.PointF(yy, xx)
-        Form2.PictureBox1.CreateGraphics.DrawString(drawString, drawFont, drawBrush, drawPoint)
+        Dim gr As Graphics = Form2.PictureBox1.CreateGraphics
+        gr.DrawString(drawString, drawFont, drawBrush, drawPoint)
+        gr.Dispose() : drawBrush.Dispose() : drawFont.Dispose()
     End Sub
 
 

@@ -1,9 +1,9 @@
 Module Module2
     Public Sub Closer()
         Dim R As Integer
-        ' Rnd returns a value in [0, 1), so R runs from 0 to 10. The argument passed below is the
+        ' Rnd returns a value in [0, 1), so R runs from 0 to 11. The argument passed below is the
         ' loop step, and a larger step draws fewer frames.
-        R = Int(11 * Rnd())
+        R = Int(12 * Rnd())
         Select Case R
             Case 0
                 Call Shed1(1)

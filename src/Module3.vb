@@ -14,7 +14,7 @@ Module Module3
         Using dataFile As New Microsoft.VisualBasic.FileIO.TextFieldParser(FileName)
             With dataFile
                 .TextFieldType = FileIO.FieldType.Delimited
-                .SetDelimiters(CStr(16) & CStr(19))
+                .SetDelimiters(Chr(16) & Chr(19))
                 Do Until .EndOfData
                     Try
                         Dim line() As String = .ReadFields()
@@ -236,8 +236,7 @@ Module Module3
                     ' Removal only touches text from k onward, so n = k - 1 and earlier positions
                     ' stay valid.
                     Data = Left(Data, k - 1) + Right(Data, Len(Data) - n)
-                End If
-                If strdata3 = strData2 Then
+                ElseIf strdata3 = strData2 Then
                     Data = Left(Data, k - 1) + Right(Data, Len(Data) - n)
                 End If
                 ' InStrRev throws on a start of 0, so the loop stops at k = 1 instead of searching

@@ -31,6 +31,13 @@ Public Class ConsoleTests
         Type(f, "1", "1", "2", "0")
         f.DrawButton.PerformClick()
         Assert.Equal("[Red](0,0)(1,1)[Black](1,1)(2,0)", FigureData)
+        ' 白色 (typed) recolours the last segment, and it is drawn white over the black: plane point (1.5,0.5).
+        f.ColorBox.Text = "白色"
+        Pump(Function() False, 1)
+        f.DrawButton.PerformClick()
+        Assert.Equal("[Red](0,0)(1,1)[White](1,1)(2,0)", FigureData)
+        Pump(Function() False, 1)
+        Assert.Equal(Drawing.Color.White.ToArgb(), ScreenColour(435, 296))
     End Sub
 
     <Fact>

@@ -19,7 +19,7 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub ReadListsFigureFilesAndLoadsTheChosenOne()
-        IO.File.WriteAllText(IO.Path.Combine(Folder, "Z-one.txt"), "[Red](0,0)(3,3)[Blue](1,0)(1,4)")
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "Z-one.txt"), "[Red](0,0)(3,3)[Blue](1,0)(1,4)[Green](0,0)(2,1.1619)")
         IO.File.WriteAllText(IO.Path.Combine(Folder, "one.txt"), "[Red](0,0)(1,1)")
         SaveCheck = False
         ShowConsole().ReadButton.PerformClick()
@@ -31,7 +31,7 @@ Public Class ProgramTests
         Assert.True(d.Visible)
         d.ListBox1.SelectedIndex = 0
         d.OK_Button.PerformClick()
-        Assert.Equal("[Red](0,0)(3,3)[Blue](1,0)(1,4)", FigureData)
+        Assert.Equal("[Red](0,0)(3,3)[Blue](1,0)(1,4)[Green](0,0)(2,1.1619)", FigureData)
         Assert.True(SaveCheck)
         Assert.False(d.Visible)
     End Sub

@@ -50,6 +50,12 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub CutDuplicationsKeepsTheLastCopy()
+        Assert.Equal("[L(3,4)(1,2)", CutDuplications("[L(1,2)(3,4)[L(3,4)(1,2)"))
+        Assert.Equal("[Red](1,2)(1,2)", CutDuplications("[Red](1,2)(1,2)[Red](1,2)(1,2)"))
+    End Sub
+
+    <Fact>
     Public Sub GcmOfSignedValues()
         Assert.Equal(20, GCM(40, 20))
         Assert.Equal(6, GCM(-12, 18))
