@@ -234,8 +234,8 @@ Public Class Form1
         SenbunSakujyo = True
 
         ' 始点終点を入れ替えた場合を考慮した条件式を作る。
-        SakujyoData = "(" & CStr(ShisyaGonyu(x1)) & "," & CStr(ShisyaGonyu(y1)) & ")" & "(" & CStr(ShisyaGonyu(x2)) & "," & CStr(ShisyaGonyu(y2)) & ")"
-        HanteiData = "(" & CStr(ShisyaGonyu(x2)) & "," & CStr(ShisyaGonyu(y2)) & ")" & "(" & CStr(ShisyaGonyu(x1)) & "," & CStr(ShisyaGonyu(y1)) & ")"
+        SakujyoData = "(" & ShisyaGonyu(x1) & "," & ShisyaGonyu(y1) & ")" & "(" & ShisyaGonyu(x2) & "," & ShisyaGonyu(y2) & ")"
+        HanteiData = "(" & ShisyaGonyu(x2) & "," & ShisyaGonyu(y2) & ")" & "(" & ShisyaGonyu(x1) & "," & ShisyaGonyu(y1) & ")"
 
         ' 比較対象がなければ、何もせず、終わる
         If Not (CutLine(SakujyoData) Or CutLine(HanteiData)) Then
@@ -404,18 +404,16 @@ Public Class Form1
 
     Public Function ShisyaGonyu(ByVal Atai As String) As Single
         Dim Shousu As Single        ' 小数点を許して変換する中間データ
-        Dim EnShisyaGonyu As Single
 
         ' Takes the value in tenths and then truncates. "3.47" gives 34.7, Int(34.75) = 34, result
         ' 3.4. "-3.47" gives -3.4, because the sign is handled separately so negatives also move
         ' toward zero. Val reads only the leading number, so "abc" gives 0.
-        Shousu = CSng(10 * Val(Atai))   ' 四捨五入の下処理
+        Shousu = 10 * Val(Atai)         ' 四捨五入の下処理
         If Shousu < 0.0 Then
-            EnShisyaGonyu = CSng(-Int(-Shousu + 0.05) / 10)
+            ShisyaGonyu = -Int(-Shousu + 0.05) / 10
         Else
-            EnShisyaGonyu = CSng(Int(Shousu + 0.05) / 10)
+            ShisyaGonyu = Int(Shousu + 0.05) / 10
         End If
-        ShisyaGonyu = EnShisyaGonyu     ' 四捨五入の実行
     End Function
 
     ' ----------------------------------------
@@ -503,8 +501,6 @@ Public Class Form1
     End Sub
 
     Private Sub 保存Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
-        Dim aaa As String
-        aaa = FigureData
         ' Dialog2 systemform2 の内部データの有無を確認
 
         If FigureData = "" Then

@@ -174,10 +174,10 @@ Module Module1
         ' Drawing through CreateGraphics is not kept. A repaint of the picture box erases it.
         Dim gr As Graphics = Form2.PictureBox1.CreateGraphics()
         gr.DrawLine(Pn1, _
-                                        CSng(XLeave + 20 * x1), _
-                                        YLeave - 20 * CSng(y1), _
-                                        XLeave + 20 * CSng(x2), _
-                                        YLeave - 20 * CSng(y2))
+                                        XLeave + 20 * x1, _
+                                        YLeave - 20 * y1, _
+                                        XLeave + 20 * x2, _
+                                        YLeave - 20 * y2)
         gr.Dispose() : Pn1.Dispose()
 
     End Sub
@@ -246,7 +246,7 @@ Module Module1
 
         ' Coordinates are kept to tenths by scaling by 10 and truncating toward zero. For example,
         ' 1.25 becomes 12 and -1.25 becomes -12, not -13.
-        FXa = Val(10 * Val(Mid(PointData, Piki + 1, Piki2 - Piki - 1)))
+        FXa = 10 * Val(Mid(PointData, Piki + 1, Piki2 - Piki - 1))
 
         If FXa < 0 Then
             OuterData = -Int(-FXa)
@@ -260,7 +260,7 @@ Module Module1
         Piki = Piki2 + 1
         Piki2 = InStr(Piki, PointData, ")(")
 
-        FYa = Val(10 * Val(Mid(PointData, Piki, Piki2 - Piki)))
+        FYa = 10 * Val(Mid(PointData, Piki, Piki2 - Piki))
 
         If FYa < 0 Then
             OuterData = -Int(-FYa)
@@ -271,7 +271,7 @@ Module Module1
         Form1.y1.Text = FYa / 10
         Piki = Piki2 + 2
         Piki2 = InStr(Piki, PointData, ",")
-        FXb = Val(10 * Val(Mid(PointData, Piki, Piki2 - Piki)))
+        FXb = 10 * Val(Mid(PointData, Piki, Piki2 - Piki))
 
         If FXb < 0 Then
             OuterData = -Int(-FXb)
@@ -283,7 +283,7 @@ Module Module1
 
         Piki = Piki2 + 1
         Piki2 = InStr(Piki, PointData, ")")
-        FYb = Val(10 * Val(Mid(PointData, Piki, Piki2 - Piki)))
+        FYb = 10 * Val(Mid(PointData, Piki, Piki2 - Piki))
 
         If FYb < 0 Then
             OuterData = -Int(-FYb)
@@ -333,7 +333,6 @@ Module Module1
         ElseIf (BuffM * BuffB < 0) Then
             BuffM = -1 * Abs(BuffM) : BuffB = Abs(BuffB)
         End If
-        If BuffM = 0 Then BuffB = 1
         If BuffM = 0 Then BuffB = 1
 
         ' The x range is always written low end first.
@@ -773,7 +772,7 @@ Part2:
 
     Public Function MakeZahyoData(ByVal ExpData As String) As String
         Dim Fa, Fb, Fc, Fx1, Fx2, Fy2 As Integer
-        Dim youA, youB, back As Integer
+        Dim youA, youB As Integer
 
 
         Dim Piki, Piki2 As Integer
@@ -801,8 +800,8 @@ Part2:
 
         '  fxは直線の指定で、必ず一意的に定まる。
         If Fa = 0 Then
-            MakeZahyoData = "(" & Val(Fx2) / 10 & "," _
-            & Val(Fx1) / 10 & ")(" & Val(Fy2) / 10 & "," & Val(Fc) / 10 & ")"
+            MakeZahyoData = "(" & Fx2 / 10 & "," _
+            & Fx1 / 10 & ")(" & Fy2 / 10 & "," & Fc / 10 & ")"
             Exit Function
         End If
 
@@ -816,12 +815,11 @@ Part2:
         Fy1 = youA / youB
         youA = Fx1 * Fb * Fy2 + Fa * Fc * 10
         youB = 10 * Fa * Fb
-        back = GCM(Abs(youA), Abs(youB))
         Rx = youA / youB
 
         ' Str puts a leading space before non-negative numbers, unlike the Val(...)/10 parts.
-        MakeZahyoData = "(" & Val(Fx2) / 10 & "," & Str(Fy1) & ")" & _
-        "(" & Val(Fy2) / 10 & "," & Str(Rx) & ")"
+        MakeZahyoData = "(" & Fx2 / 10 & "," & Str(Fy1) & ")" & _
+        "(" & Fy2 / 10 & "," & Str(Rx) & ")"
 
 
     End Function

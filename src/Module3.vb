@@ -9,7 +9,6 @@ Module Module3
     Public Function ReadFigureData(ByVal FileName As String) As String
         ' The wipe plays on Form2's picture box before the file is read.
         Call Closer()
-        Dim strField As String
         Dim strLine As String = ""
         Using dataFile As New Microsoft.VisualBasic.FileIO.TextFieldParser(FileName)
             With dataFile
@@ -21,8 +20,7 @@ Module Module3
                         ' Fields and lines are appended with nothing between them, so the result
                         ' is one string with no line breaks.
                         For Each field As String In line
-                            strField = field
-                            strLine &= strField
+                            strLine &= field
                         Next
                     Catch e As Microsoft.VisualBasic.FileIO.MalformedLineException
                         ' A malformed line is reported and skipped, and reading goes on.
