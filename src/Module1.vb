@@ -182,12 +182,12 @@ Module Module1
 
     End Sub
 
-    Public Sub DrawCoordinateVale(ByVal yy As Single, ByVal xx As Single, ByVal drawString As String)
+    Public Sub DrawCoordinateVale(ByVal x As Single, ByVal y As Single, ByVal drawString As String)
 
         Dim drawFont As New System.Drawing.Font("Arial", 16)
         Dim drawBrush As New System.Drawing.SolidBrush(System.Drawing.Color.DimGray)
-        ' yy is the horizontal pixel and xx the vertical one of the text's top-left corner.
-        Dim drawPoint As New System.Drawing.PointF(yy, xx)
+        ' x and y are the pixel position of the text's top-left corner.
+        Dim drawPoint As New System.Drawing.PointF(x, y)
         Dim gr As Graphics = Form2.PictureBox1.CreateGraphics
         gr.DrawString(drawString, drawFont, drawBrush, drawPoint)
         gr.Dispose() : drawBrush.Dispose() : drawFont.Dispose()
@@ -360,10 +360,10 @@ Module Module1
         '   5. Inner Line
         '   6. In same Line, cross lyneLines
 
-        Dim InnerChild, InnerMother As Integer
+        Dim NextTop, TopEnd As Integer
         Dim BuffA, buffB, BuffFB As String
 
-        Dim Muda, I2 As Integer
+        Dim NextEnd, I2 As Integer
 
         BuffA = "" : buffB = ""
 
@@ -372,33 +372,33 @@ Module Module1
 
             ' Takes the first record up to the ")" that closes its range. It is removed from the
             ' working text before any partner is searched for.
-            InnerMother = InStr(InStr(Piki, ExpZahyoData, ")") + 1, ExpZahyoData, ")")
+            TopEnd = InStr(InStr(Piki, ExpZahyoData, ")") + 1, ExpZahyoData, ")")
             '
-            BuffA = Left(ExpZahyoData, InnerMother)
-            ExpZahyoData = Right(ExpZahyoData, Len(ExpZahyoData) - InnerMother)
+            BuffA = Left(ExpZahyoData, TopEnd)
+            ExpZahyoData = Right(ExpZahyoData, Len(ExpZahyoData) - TopEnd)
 
-            InnerChild = InStr(1, ExpZahyoData, "[")
+            NextTop = InStr(1, ExpZahyoData, "[")
             '  最終行　が　二種類に限るケースがあり
-            If InnerChild = 0 Then
+            If NextTop = 0 Then
                 buffB = buffB + BuffA
                 Exit Do
             End If
-            Do While InnerChild <> 0
+            Do While NextTop <> 0
 
-                I2 = InStr(InnerChild, ExpZahyoData, ")")
-                Muda = InStr(I2 + 1, ExpZahyoData, ")")
+                I2 = InStr(NextTop, ExpZahyoData, ")")
+                NextEnd = InStr(I2 + 1, ExpZahyoData, ")")
 
-                If Muda <> 0 Then
+                If NextEnd <> 0 Then
 
-                    BuffFB = Mid(ExpZahyoData, InnerChild, Muda - InnerChild + 1)
+                    BuffFB = Mid(ExpZahyoData, NextTop, NextEnd - NextTop + 1)
 
 
                     Dim Btemp As String
                     Btemp = Togo(BuffA, BuffFB)
                     If Btemp = "" Then
                         ' No partner merged with this record, so it goes to the output unchanged.
-                        InnerChild = InStr(InnerChild + 1, ExpZahyoData, "[")
-                        If InnerChild = 0 Then
+                        NextTop = InStr(NextTop + 1, ExpZahyoData, "[")
+                        If NextTop = 0 Then
                             buffB = buffB + BuffA
                             Exit Do
                         End If
@@ -407,23 +407,23 @@ Module Module1
                         ' The merged record replaces the partner in place and the first record is
                         ' dropped. The merged result is therefore compared again later, so a chain
                         ' of touching pieces merges step by step.
-                        ExpZahyoData = Left(ExpZahyoData, InnerChild - 1) & _
+                        ExpZahyoData = Left(ExpZahyoData, NextTop - 1) & _
                                         Btemp & _
-                                         Right(ExpZahyoData, Len(ExpZahyoData) - Muda)
+                                         Right(ExpZahyoData, Len(ExpZahyoData) - NextEnd)
 
                         Exit Do
 
                     End If
 
                 Else
-                    If InnerChild <> 0 Then
+                    If NextTop <> 0 Then
                         Exit Do
 
                     End If
                 End If
             Loop
             ' Find Next Top Piki
-            If Muda = 0 Then Exit Do
+            If NextEnd = 0 Then Exit Do
             Piki = InStr(ExpZahyoData, "[")
 
         Loop
