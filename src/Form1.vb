@@ -25,7 +25,7 @@ Public Class Form1
 
     Private Sub Form1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
     End Sub
-    Private Sub From1_最小化ボタン(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Form1_最小化ボタン(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
     End Sub
     Private Sub Form1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         ' TopMost is dropped when focus leaves, so the form does not stay above other windows.
@@ -420,44 +420,44 @@ Public Class Form1
     ' 各 座標入力窓 の 前処理をしたい
 
     ' x1 座標の前処理
-    Private Sub x1_TextCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x1.Click
+    Private Sub x1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x1.Click
         x1.SelectAll()                                    ' x1 テキストの既存値を選択状態に
     End Sub
-    Private Sub x1_TextTabChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x1.Enter
+    Private Sub x1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x1.Enter
         x1.SelectAll()                                    ' x1 テキストの既存値を選択状態に
     End Sub
     ' y1 座標の前処理
-    Private Sub y1_TextCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.Click
+    Private Sub y1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.Click
         y1.SelectAll()                                    ' y1 テキストの既存値を選択状態に
     End Sub
-    Private Sub y1_TextTabCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.Enter
+    Private Sub y1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.Enter
         y1.SelectAll()                                    ' y1 テキストの既存値を選択状態に
     End Sub
 
     ' x2 座標の前処理
-    Private Sub x2_TextCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.Click
+    Private Sub x2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.Click
         x2.SelectAll()                                    ' x2 テキストの既存値を選択状態に
     End Sub
-    Private Sub x2_TextTabCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.Enter
+    Private Sub x2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.Enter
         x2.SelectAll()                                    ' x2 テキストの既存値を選択状態に
     End Sub
 
     ' y2 座標の前処理
-    Private Sub y2_TextCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.Click
+    Private Sub y2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.Click
         y2.SelectAll()                                    ' y2 テキストの既存値を選択状態に
     End Sub
-    Private Sub y2_TextTabCclik(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.Enter
+    Private Sub y2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.Enter
         y2.SelectAll()                                    ' y2 テキストの既存値を選択状態に
     End Sub
 
     ' ----------------------------------------
     Private Sub x1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x1.TextChanged
     End Sub
-    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.TextChanged
+    Private Sub y1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y1.TextChanged
     End Sub
-    Private Sub TextBox3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.TextChanged
+    Private Sub x2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles x2.TextChanged
     End Sub
-    Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.TextChanged
+    Private Sub y2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles y2.TextChanged
     End Sub
 
     Private Sub 線分の色指定_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorBox.SelectedIndexChanged
@@ -563,7 +563,7 @@ Public Class Form1
         End Select
     End Sub
 
-    Private Sub OK_Button_Click(ByVal sender As Object, _
+    Private Sub ENDButton_Click(ByVal sender As Object, _
                     ByVal e As EventArgs) Handles ENDButton.Click
         Dim answer As MsgBoxResult
         ' When the user answers Yes, this handler does not close the form.
