@@ -513,11 +513,7 @@ Public Class Form1
     End Sub
 
     Private Sub HelpButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpWebButton.Click
-        Dim P As New System.Diagnostics.Process
-
-        P.StartInfo.FileName = HelpHtmlFile
-        P.Start()
-        P.Dispose()
+        Call Open_Help()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -205,6 +205,7 @@ Module Module1
         ' The relative file name is resolved against the current directory and opened with the
         ' program associated with it.
         p.Start()
+        p.Dispose()
     End Sub
 #End Region
 #Region "Exp Manage"
